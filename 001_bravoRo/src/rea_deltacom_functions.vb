@@ -72,6 +72,7 @@ Module rea_deltacom_functions
         ' implicit conversion, e.g. "0" to 0.
         Ergebnis = DelCom.DelCom_Funktionsergebnis
         Buffer = DelCom.DelCom_Parameter
+        Return Ergebnis
 
     End Function
 
