@@ -50,8 +50,8 @@ Public Class Uebergabe
 
     Public ReadOnly Property REA_FKT_ERG() As String
         Get
-            ' Short widened to Integer, then text: -3 gives "-3", and 0 before any call.
-            REA_FKT_ERG = CStr(CInt(G_FERGEBNIS))
+            ' The Short result as text: -3 gives "-3", and 0 before any call.
+            REA_FKT_ERG = CStr(G_FERGEBNIS)
         End Get
     End Property
 End Class
